@@ -6,7 +6,7 @@ Imports System.Net.Sockets
 
 Module MdlTcpClient
     ''' <summary>
-    ''' Sends one command on an already connected client. It returns 0 on success and 1 on any
+    ''' Sends one command on an already connected client. It returns 0 on success and -1 on any
     ''' exception; the exception is not passed on.
     ''' </summary>
     Function PutTcpIpClient(ByRef client As TcpClient, ByVal dt As String) As Integer
@@ -22,13 +22,13 @@ Module MdlTcpClient
 
             Return 0
         Catch ex As Exception
-            Return 1
+            Return -1
         End Try
     End Function
 
     ''' <summary>
     ''' Sends a command, then takes the reply from a single Read of up to 4007 bytes. It returns 0
-    ''' or 1 like PutTcpIpClient.
+    ''' or -1 like PutTcpIpClient.
     ''' </summary>
     Function QeryTcpIpClient(ByRef client As TcpClient, ByVal dt As String, ByRef QryDt As String) As Integer
         Try
@@ -50,7 +50,7 @@ Module MdlTcpClient
             QryDt = Mid(QryDt, 1, i)
             Return 0
         Catch ex As Exception
-            Return 1
+            Return -1
         End Try
     End Function
 
@@ -66,20 +66,24 @@ Module MdlTcpClient
             QryDt = Mid(QryDt, 1, i)
             Return 0
         Catch ex As Exception
-            Return 1
+            Return -1
         End Try
     End Function
 
     ''' <summary>
-    ''' The port text must convert with CInt. A non-numeric port or a failed connect returns 1.
+    ''' Connects a new client in place of the given one, which is closed, so that each run connects
+    ''' afresh. The port text must convert with CInt. A non-numeric port or a failed connect
+    ''' returns -1.
     ''' </summary>
     Function OpenTcpIpClient(ByRef client As TcpClient, ByVal strIpAdrs As String, ByVal strPortNo As String) As Integer
         Try
             OpenTcpIpClient = 0
+            client.Close()
+            client = New TcpClient
             client.Connect(strIpAdrs, CInt(strPortNo))
             Dim stream As NetworkStream = client.GetStream()
         Catch ex As Exception
-            Return 1
+            Return -1
         End Try
     End Function
 

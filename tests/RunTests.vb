@@ -99,6 +99,30 @@ Public Class RunTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ASecondStartConnectsAfresh()
+        Analyzer.InBandPoints = 1
+        Using form As frmU3800_Ext_SG_VCorrection = ShowAtInstruments()
+            form.Rad_VCorr_Type2.Checked = True
+            form.Btn_VCorrStart.PerformClick()
+            form.Btn_VCorrStart.PerformClick()
+            Assert.Equal("1 / 1", form.Lbl_Count.Text)
+        End Using
+        Assert.Equal(2, Received(Analyzer, "VCINBEXTFINISH", 2).Where(Function(c) c = "VCINBEXTFINISH").Count())
+    End Sub
+
+    ''' <summary>Start reports a bad address or a failed query when the call gives less than 0.</summary>
+    <Fact>
+    Public Sub FailuresGiveTheValueThatStartTests()
+        Dim client As New Net.Sockets.TcpClient
+        Dim reply As String = ""
+        Assert.True(OpenTcpIpClient(client, "127.0.0.1", FreePort()) < 0)
+        Assert.True(OpenTcpIpClient(client, "", AnalyzerPort) < 0)
+        Assert.True(QeryTcpIpClient(client, "CF?", reply) < 0)
+        Assert.Equal(0, OpenTcpIpClient(client, "127.0.0.1", AnalyzerPort))
+        client.Close()
+    End Sub
+
     ''' <summary>Shows the form and types the stand-ins' addresses into it, as a user does.</summary>
     Private Function ShowAtInstruments() As frmU3800_Ext_SG_VCorrection
         Dim form As frmU3800_Ext_SG_VCorrection = ShowForm()
