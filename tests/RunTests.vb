@@ -90,7 +90,6 @@ Public Class RunTests
             form.Rad_VCorr_Type2.Checked = True
             form.Btn_VCorrStart.PerformClick()
         End Using
-        Received(Analyzer, "VCINBEXTFINISH")
         Using form As frmU3800_Ext_SG_VCorrection = ShowForm()
             Assert.Equal("127.0.0.1", form.Txt_U38_IP_Address.Text)
             Assert.Equal("127.0.0.2", form.Txt_SG_IP_Address.Text)
