@@ -10,7 +10,7 @@
 #include <strings.h>
 #include <time.h>
 
-/* The file's text, with '\' in its name taken as a path separator; NULL when it can't be read. */
+/* The file's text, with '\' in its name taken as a path separator; empty when it can't be read. */
 static char *read_file(const char *file, char **path)
 {
     FILE *f;
@@ -23,7 +23,7 @@ static char *read_file(const char *file, char **path)
             *c = '/';
     f = fopen(*path, "rb");
     if (!f)
-        return NULL;
+        return calloc(1, 1);
     fseek(f, 0, SEEK_END);
     len = ftell(f);
     fseek(f, 0, SEEK_SET);
@@ -73,15 +73,13 @@ int GetPrivateProfileStringA(const char *app, const char *key, const char *def, 
     const char *found = def ? def : "";
     int in_section = 0, n = 0;
 
-    if (text) {
-        line = malloc(strlen(text) + 1);
-        while (next_line(&rest, line, &sec, &k, &v)) {
-            if (sec)
-                in_section = strcasecmp(sec, app) == 0;
-            else if (in_section && k && strcasecmp(k, key) == 0) {
-                found = v;
-                break;
-            }
+    line = malloc(strlen(text) + 1);
+    while (next_line(&rest, line, &sec, &k, &v)) {
+        if (sec)
+            in_section = strcasecmp(sec, app) == 0;
+        else if (in_section && k && strcasecmp(k, key) == 0) {
+            found = v;
+            break;
         }
     }
     if (size > 0) {
@@ -91,10 +89,8 @@ int GetPrivateProfileStringA(const char *app, const char *key, const char *def, 
         memcpy(buf, found, n);
         buf[n] = '\0';
     }
-    if (text) {
-        free(line);
-        free(text);
-    }
+    free(line);
+    free(text);
     free(path);
     return n;
 }
@@ -106,18 +102,15 @@ int WritePrivateProfileStringA(const char *app, const char *key, const char *val
     int in_section = 0, done = 0;
     FILE *f;
 
-    if (!text)
-        text = calloc(1, 1);
     if (!value)
         value = "";
-    line = malloc(strlen(text) + 1);
     f = fopen(path, "wb");
     if (!f) {
-        free(line);
         free(text);
         free(path);
         return 0;
     }
+    line = malloc(strlen(text) + 1);
     for (rest = text, start = rest; next_line(&rest, line, &sec, &k, &v); start = rest) {
         if (sec) {
             if (in_section && !done) {
