@@ -261,8 +261,8 @@ Module MdlIniFile
 
     Public Function ReadIniFile_SG_OUT_LVL() As String
 
-        ' Four characters return at most 3, which the default "-20" fills exactly.
-        Dim str_buf As String = "    "
+        ' Sixteen characters return at most 15, enough for a level such as "-100.5".
+        Dim str_buf As String = "                "
         Dim Sec As String = "SG_OUTPUT"
         Dim Entry As String = "LEVEL"
         Dim DefaultString As String = "-20"

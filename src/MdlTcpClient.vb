@@ -88,10 +88,8 @@ Module MdlTcpClient
     End Function
 
     Sub CloseTcpIpClient(ByRef client As TcpClient)
-        ' A client that is not connected is not closed here.
-        If client.Connected Then
-            client.Close()
-        End If
+        ' A client is closed even when it is not connected, so that its socket is released.
+        client.Close()
     End Sub
 
 

@@ -5,7 +5,7 @@ Imports System
 
 Public Class frmU3800_Ext_SG_VCorrection
 
-    Public Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Long)
+    Public Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     ''' <summary>
     ''' Copies the form fields into the shared settings and saves them to the INI file before each
@@ -65,6 +65,8 @@ Public Class frmU3800_Ext_SG_VCorrection
         End If
 
         If TcpipConnect = False Then
+            CloseTcpIpClient(U38_client)
+            CloseTcpIpClient(SG_client)
             Exit Sub
         End If
 
@@ -115,6 +117,8 @@ Public Class frmU3800_Ext_SG_VCorrection
                     ret = QeryTcpIpClient(U38_client, "VCFSEXTSTPSZ?", Resp)
                     If ret < 0 Then
                         ret = MsgBox("VCFSEXTSTPSZ? query command error.")
+                        CloseTcpIpClient(U38_client)
+                        CloseTcpIpClient(SG_client)
                         Exit Sub
                     Else
                         ' This reply is the loop count. A reply of 0 runs no steps and goes
@@ -190,6 +194,8 @@ Public Class frmU3800_Ext_SG_VCorrection
                 ret = QeryTcpIpClient(U38_client, "VCINBEXTSTPSZ?", Resp)
                 If ret < 0 Then
                     ret = MsgBox("VCINBEXTSTPSZ? query command error.")
+                    CloseTcpIpClient(U38_client)
+                    CloseTcpIpClient(SG_client)
                     Exit Sub
                 Else
                     U38_StepFreq = Resp

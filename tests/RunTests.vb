@@ -122,6 +122,28 @@ Public Class RunTests
         client.Close()
     End Sub
 
+    ''' <summary>A step-size query that fails ends the run with the generator's connection closed too.</summary>
+    <Theory, InlineData(False, "VCFSEXTSTPSZ?"), InlineData(True, "VCINBEXTSTPSZ?")>
+    Public Sub AFailedStepQueryAlsoClosesTheGeneratorConnection(ByVal inBand As Boolean, ByVal query As String)
+        Analyzer.DropOn = query
+        Using form As frmU3800_Ext_SG_VCorrection = ShowAtInstruments(), closer As New Timer With {.Interval = 500}
+            ' The timer closes the error's message box, as a user's click on OK would.
+            AddHandler closer.Tick, Sub()
+                                        For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot form).ToList()
+                                            box.Close()
+                                        Next
+                                    End Sub
+            closer.Start()
+            form.Rad_VCorr_Type2.Checked = inBand
+            form.Btn_VCorrStart.PerformClick()
+        End Using
+        Dim deadline As Date = Date.Now.AddSeconds(5)
+        Do While Generator.Sessions > 0 AndAlso Date.Now < deadline
+            Threading.Thread.Sleep(20)
+        Loop
+        Assert.Equal(0, Generator.Sessions)
+    End Sub
+
     ''' <summary>Shows the form and types the stand-ins' addresses into it, as a user does.</summary>
     Private Function ShowAtInstruments() As frmU3800_Ext_SG_VCorrection
         Dim form As frmU3800_Ext_SG_VCorrection = ShowForm()

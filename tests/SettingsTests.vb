@@ -23,11 +23,11 @@ Public Class SettingsTests
     <Fact>
     Public Sub LoadShowsTheIniValues()
         File.WriteAllText(IniFile, "[TCPIP]" & vbCrLf & "U38_ADRS=127.0.0.1" & vbCrLf & "SG_ADRS=127.0.0.2" & vbCrLf &
-                          "[SG_OUTPUT]" & vbCrLf & "LEVEL=-10.0" & vbCrLf & "[VCorr]" & vbCrLf & "Type=InBand" & vbCrLf)
+                          "[SG_OUTPUT]" & vbCrLf & "LEVEL=-10.50" & vbCrLf & "[VCorr]" & vbCrLf & "Type=InBand" & vbCrLf)
         Using form As frmU3800_Ext_SG_VCorrection = ShowForm()
             Assert.Equal("127.0.0.1", form.Txt_U38_IP_Address.Text)
             Assert.Equal("127.0.0.2", form.Txt_SG_IP_Address.Text)
-            Assert.Equal("-10", form.Txt_SG_Out_Level.Text)
+            Assert.Equal("-10.5", form.Txt_SG_Out_Level.Text)
             Assert.True(form.Rad_VCorr_Type2.Checked)
             Assert.False(form.Rad_VCorr_Type1.Checked)
         End Using

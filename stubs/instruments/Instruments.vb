@@ -17,6 +17,10 @@ Imports System.Threading
 Public Class Instrument
     Public ReadOnly Name As String
     Public ReadOnly Commands As New List(Of String)
+    ''' <summary>A command on which the device resets the connection, so that the program's read fails.</summary>
+    Public DropOn As String
+    ''' <summary>How many connections are open.</summary>
+    Public Sessions As Integer
     Private ReadOnly Greeting As String
     Private ReadOnly Listener As TcpListener
 
@@ -49,6 +53,7 @@ Public Class Instrument
     End Sub
 
     Private Sub Talk(ByVal client As TcpClient)
+        Interlocked.Increment(Sessions)
         Using client
             Dim reader As New StreamReader(client.GetStream(), Encoding.ASCII)
             Dim writer As New StreamWriter(client.GetStream(), Encoding.ASCII) With {.AutoFlush = True, .NewLine = vbCrLf}
@@ -61,6 +66,11 @@ Public Class Instrument
                         SyncLock Commands
                             Commands.Add(command)
                         End SyncLock
+                        If command = DropOn Then
+                            client.LingerState = New LingerOption(True, 0)
+                            client.Client.Close()
+                            Exit Do
+                        End If
                         Dim reply As String = Answer(command)
                         If reply IsNot Nothing Then writer.WriteLine(reply)
                     End If
@@ -70,6 +80,7 @@ Public Class Instrument
                 ' The program closed the connection.
             End Try
         End Using
+        Interlocked.Decrement(Sessions)
     End Sub
 
     ''' <summary>The answer to a query, or Nothing for a command.</summary>

@@ -138,8 +138,8 @@ int WritePrivateProfileStringA(const char *app, const char *key, const char *val
     return 1;
 }
 
-/* The program declares it with a VB Long, a 64-bit count of milliseconds. */
-void Sleep(long long ms)
+/* A 32-bit count of milliseconds, as the Windows call takes. */
+void Sleep(unsigned int ms)
 {
     struct timespec t = { ms / 1000, (ms % 1000) * 1000000L };
 
