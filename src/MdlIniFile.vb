@@ -157,14 +157,14 @@ Module MdlIniFile
     ''' The port is stored as text exactly as passed. The reader also returns text, so callers
     ''' convert it.
     ''' </summary>
-    Public Sub WriteIniFile_SG_PortNo(ByVal SG_TCPIP As String)
+    Public Sub WriteIniFile_SG_PortNo(ByVal SG_Port As String)
 
         Dim Sec As String = "TCPIP"
         Dim Entry As String = "SG_PORT"
         Dim Ini_Filename As String = INI_FILE
 
         Dim ret As Integer
-        ret = WritePrivateProfileString(Sec, Entry, SG_TCPIP, Ini_Filename)
+        ret = WritePrivateProfileString(Sec, Entry, SG_Port, Ini_Filename)
 
     End Sub
 
@@ -188,14 +188,14 @@ Module MdlIniFile
         Return (str_buf)
 
     End Function
-    Public Sub WriteIniFile_U38_PortNo(ByVal U38_TCPIP As String)
+    Public Sub WriteIniFile_U38_PortNo(ByVal U38_Port As String)
 
         Dim Sec As String = "TCPIP"
         Dim Entry As String = "U38_PORT"
         Dim Ini_Filename As String = INI_FILE
 
         Dim ret As Integer
-        ret = WritePrivateProfileString(Sec, Entry, U38_TCPIP, Ini_Filename)
+        ret = WritePrivateProfileString(Sec, Entry, U38_Port, Ini_Filename)
 
     End Sub
 
@@ -310,7 +310,7 @@ Module MdlIniFile
         Return (str_buf)
 
     End Function
-    Public Sub WriteIniFile_SG_OUT_ON_Para(ByVal SG_OUT_OFF_CMD As String)
+    Public Sub WriteIniFile_SG_OUT_ON_Para(ByVal SG_OUT_ON_CMD As String)
 
         Dim Sec As String = "SG_OUTPUT"
         ' The key is spelled with two underscores. The reader uses the same spelling, so both must
@@ -319,7 +319,7 @@ Module MdlIniFile
         Dim Ini_Filename As String = INI_FILE
 
         Dim ret As Integer
-        ret = WritePrivateProfileString(Sec, Entry, SG_OUT_OFF_CMD, Ini_Filename)
+        ret = WritePrivateProfileString(Sec, Entry, SG_OUT_ON_CMD, Ini_Filename)
 
     End Sub
     Public Function ReadIniFile_SG_OUT_ON_Para() As String
@@ -403,14 +403,14 @@ Module MdlIniFile
         Return (str_buf)
 
     End Function
-    Public Sub WriteIniFile_SG_OUT_LVL_Unit(ByVal SG_OUT_LVL_CMD As String)
+    Public Sub WriteIniFile_SG_OUT_LVL_Unit(ByVal SG_OUT_LVL_UNT As String)
 
         Dim Sec As String = "SG_OUTPUT"
         Dim Entry As String = "LEVEL_UNIT"
         Dim Ini_Filename As String = INI_FILE
 
         Dim ret As Integer
-        ret = WritePrivateProfileString(Sec, Entry, SG_OUT_LVL_CMD, Ini_Filename)
+        ret = WritePrivateProfileString(Sec, Entry, SG_OUT_LVL_UNT, Ini_Filename)
 
     End Sub
 
@@ -464,7 +464,7 @@ Module MdlIniFile
         Return (str_buf)
 
     End Function
-    Public Sub WriteIniFile_SG_Freq_Unit(ByVal SG_OUT_LVL_CMD As String)
+    Public Sub WriteIniFile_SG_Freq_Unit(ByVal SG_Freq_Unit As String)
 
         Dim Sec As String = "SG_OUTPUT"
         Dim Entry As String = "FREQ_UNIT"
@@ -472,7 +472,7 @@ Module MdlIniFile
 
 
         Dim ret As Integer
-        ret = WritePrivateProfileString(Sec, Entry, SG_OUT_LVL_CMD, Ini_Filename)
+        ret = WritePrivateProfileString(Sec, Entry, SG_Freq_Unit, Ini_Filename)
 
     End Sub
 
