@@ -34,8 +34,8 @@ Public Class frmU3800_Ext_SG_VCorrection
         Dim Resp As String = Space(32)
         Dim Freq As Double
         Dim CountStr As String
-        Dim U38_Span As Long
-        Dim U38_StepFreq As Long
+        Dim U38_XmathOnCount As Long
+        Dim U38_StepCount As Long
         Dim U38_Index As Long
         Dim U38_DiffFreq As Double
 
@@ -103,13 +103,13 @@ Public Class frmU3800_Ext_SG_VCorrection
                 ' The three replies are added as numbers. A total of zero means all three are off,
                 ' and the correction is skipped.
                 ret = QeryTcpIpClient(U38_client, "XPRPDON?", Resp)
-                U38_Span = Resp
+                U38_XmathOnCount = Resp
                 ret = QeryTcpIpClient(U38_client, "XDIFFON?", Resp)
-                U38_Span = U38_Span + CLng(Resp)
+                U38_XmathOnCount = U38_XmathOnCount + CLng(Resp)
                 ret = QeryTcpIpClient(U38_client, "XMATHON?", Resp)
-                U38_Span = U38_Span + CLng(Resp)
+                U38_XmathOnCount = U38_XmathOnCount + CLng(Resp)
 
-                If U38_Span = 0 Then
+                If U38_XmathOnCount = 0 Then
                     ret = MsgBox("Xmath Function OFF.")
                 Else
                     ret = PutTcpIpClient(U38_client, "VCFSEXTINIT")
@@ -123,8 +123,8 @@ Public Class frmU3800_Ext_SG_VCorrection
                     Else
                         ' This reply is the loop count. A reply of 0 runs no steps and goes
                         ' straight to VCFSEXTFINISH.
-                        U38_StepFreq = Resp
-                        CountStr = U38_StepFreq
+                        U38_StepCount = Resp
+                        CountStr = U38_StepCount
                     End If
 
                     ret = QeryTcpIpClient(U38_client, "VCFA?", Resp)
@@ -151,7 +151,7 @@ Public Class frmU3800_Ext_SG_VCorrection
 
                     ' Abort is checked only at the top of a step, so a step that has started
                     ' always runs through VCFSEXTEXE.
-                    For U38_Index = 1 To U38_StepFreq
+                    For U38_Index = 1 To U38_StepCount
 
                         If VCorrAbort = True Then
                             Exit For
@@ -198,14 +198,14 @@ Public Class frmU3800_Ext_SG_VCorrection
                     CloseTcpIpClient(SG_client)
                     Exit Sub
                 Else
-                    U38_StepFreq = Resp
-                    CountStr = U38_StepFreq
+                    U38_StepCount = Resp
+                    CountStr = U38_StepCount
                 End If
 
                 Lbl_Count.Text = "0/" & CountStr
                 Lbl_Count.Refresh()
 
-                For U38_Index = 1 To U38_StepFreq
+                For U38_Index = 1 To U38_StepCount
 
                     If VCorrAbort = True Then
                         Exit For
