@@ -81,7 +81,6 @@ Module MdlTcpClient
             client.Close()
             client = New TcpClient
             client.Connect(strIpAdrs, CInt(strPortNo))
-            Dim stream As NetworkStream = client.GetStream()
         Catch ex As Exception
             Return -1
         End Try
